@@ -18,7 +18,8 @@ Public Class SoundsTests
         Return IO.File.ReadAllBytes(file)
     End Function
 
-    ' The largest magnitude among the 16-bit samples from index first to last.
+    ' The largest magnitude among the 16-bit samples first to last, taking every stride-th one (2
+    ' reads the left channel of a stereo file).
     Private Shared Function Peak(data As Byte(), first As Integer, last As Integer, Optional stride As Integer = 1) As Integer
         Dim result = 0
         For i = first To last
