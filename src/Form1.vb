@@ -9,6 +9,8 @@ Public Class Form1
         Dim cus1, cus2 As Byte
         Dim cmd As Byte
         Dim s1 As String
+        ' A click that failed part way leaves its tones behind, so each file starts empty.
+        sound.Clear()
 
         If NEC.Checked Then
             '1st und
@@ -73,7 +75,7 @@ Public Class Form1
 
             ' Every two characters become one byte sent after the address: "1234" gives &H12, then
             ' &H34.
-            Dim num As Integer = TextBox3.Text.Length / 2
+            Dim num As Integer = TextBox3.Text.Length \ 2
             For i As Integer = 0 To num - 1
                 '偶数桁のデータをバイナリに変換
                 s1 = TextBox3.Text.Substring(i * 2, 2)

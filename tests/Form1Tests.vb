@@ -97,6 +97,8 @@ Public Class Form1Tests
     <Fact>
     Public Sub SonySendsThreeTwelveBitFrames()
         Choose("SONY")
+        ' The two characters left from NEC are too few and fail, leaving nothing for the next file.
+        Record.Exception(Sub() Click("", "12"))
         Dim runs = ReadRuns(Click("", "A5C3"))
 
         Assert.Equal(1 + 3 * 26, runs.Count)
