@@ -137,8 +137,7 @@ Public Class Sounds
             ' When r_time is 0, neither ramp branch is reached: the rise test is never true and
             ' the fall index equals DataLengthBlock. So the division by UpDownTimeBlock never runs
             ' with 0.
-            For i = 0 _
-            To DataLengthBlock - 1
+            For i = 0 To DataLengthBlock - 1
 
                 ''台形波の計算
                 If i < UpDownTimeBlock Then
@@ -164,8 +163,7 @@ Public Class Sounds
 
             ''チャンネル数２の場合の台形波のブロック毎の作成 
         ElseIf wh.Channels = 2 Then
-            For j = 0 _
-            To DataLengthBlock - 1
+            For j = 0 To DataLengthBlock - 1
 
                 ''台形波の計算
                 If j < UpDownTimeBlock Then
