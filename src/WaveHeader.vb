@@ -80,7 +80,7 @@ Public Class WaveHeader
     ''' <param name="ch">文字を入力</param>
     ''' <returns>byte配列</returns>
     ''' <remarks></remarks>
-    Private Function SingleByteChar(ch As Char()) As Object
+    Private Function SingleByteChar(ch As Char()) As Byte()
         Dim tag_u As Byte() = System.Text.Encoding.Unicode.GetBytes(ch)
         Dim tag_b As Byte()
         Dim Charcode As Integer
@@ -97,7 +97,7 @@ Public Class WaveHeader
                 tag_b(i) = &H0
             End If
         Next
-        Return (tag_b)
+        Return tag_b
     End Function
 
 End Class
