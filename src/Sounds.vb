@@ -53,8 +53,8 @@ Public Class Sounds
 
         ''データブロックの確保
         ReDim SoundData(DataLengthSample - 1)
-        ' Must match the samples written, or the data size in the header will be wrong. In the
-        ' example above, 44100 samples × 16 / 8 adds 88200 bytes.
+        ' Must match the samples written, or the data size in the header will be wrong. One second
+        ' in mono, 44100 samples × 16 / 8, adds 88200 bytes.
         wh.SizeOfBuffer += DataLengthSample * wh.BitsPerSample / 8
 
         ''振幅値のリミット
